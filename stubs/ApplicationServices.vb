@@ -1,6 +1,5 @@
 ' Stand-in for the CAD host's .NET API: ApplicationServices and EditorInput. Only what the
 ' plug-ins call.
-Imports System.IO
 #If ACAD Then
 Namespace Autodesk.AutoCAD.ApplicationServices
 #ElseIf BRICS Then

@@ -1,8 +1,6 @@
 ' Stand-in for the CAD host's .NET API: DatabaseServices. Only what the plug-ins call. A drawing
 ' is kept in memory: layers, blocks and entities, each entity on a layer with its points. Files
 ' are the plain text of the README, not real DWG or DXF.
-Imports System.Globalization
-Imports System.IO
 #If ACAD Then
 Namespace Autodesk.AutoCAD.DatabaseServices
 #ElseIf BRICS Then
@@ -245,9 +243,8 @@ Namespace ZwSoft.ZwCAD.DatabaseServices
         ' same-named layer takes the source's definition.
         Public Sub WblockCloneObjects(identifiers As ObjectIdCollection, id As ObjectId, mapping As IdMapping, cloning As DuplicateRecordCloning, deferTranslation As Boolean)
             For Each source As Entity In identifiers.Select(Function(entityId) entityId.Target)
-                Dim sourceLayer As LayerTableRecord = source.Database.Layer(source.Layer)
-                Dim isNew As Boolean = Layers.Find(sourceLayer.Name) Is Nothing
-                If isNew OrElse cloning = DuplicateRecordCloning.Replace Then Layer(sourceLayer.Name).Name = sourceLayer.Name
+                Dim sourceLayer As LayerTableRecord = source.Database.Layer(source.Layer), target As LayerTableRecord = Layer(sourceLayer.Name)
+                If cloning = DuplicateRecordCloning.Replace Then target.Name = sourceLayer.Name
                 Append(CType(id.Target, BlockTableRecord), New Entity With {.Type = source.Type, .Layer = source.Layer, .Points = New List(Of Point2d)(source.Points)})
             Next
         End Sub
@@ -290,7 +287,7 @@ Namespace ZwSoft.ZwCAD.DatabaseServices
                 Dim fields = line.Split("#"c)(0).Split(New Char() {" "c, vbTab}, StringSplitOptions.RemoveEmptyEntries)
                 If fields.Length = 0 Then Continue For
                 Select Case fields(0).ToUpperInvariant()
-                    Case "DWG", "DXF"
+                    Case "DWG", "DXF" ' the format line of a file that Save wrote
                     Case "LAYER" : result.Layer(fields(1))
                     Case "THUMBNAIL" : result.ThumbnailBitmap = New Bitmap(16, 16)
                     Case "VIEW"

@@ -1,6 +1,5 @@
 ' Stand-in for the CAD host program: it opens a drawing, loads the plug-in in a fresh AppDomain,
 ' calls Initialize and runs the commands that the user types.
-Imports System.Reflection
 
 Namespace CadHost
     Public Module Host
