@@ -214,8 +214,12 @@ Namespace ZwSoft.ZwCAD.DatabaseServices
 
         ' Finds the layer by name, adding it when the drawing has none.
         Private Function Layer(name As String) As LayerTableRecord
-            If Layers.Find(name) Is Nothing Then Add(Layers, New LayerTableRecord With {.Name = name})
-            Return Layers.Find(name)
+            Dim record As LayerTableRecord = Layers.Find(name)
+            If record Is Nothing Then
+                record = New LayerTableRecord With {.Name = name}
+                Add(Layers, record)
+            End If
+            Return record
         End Function
 
         Private Sub Append(block As BlockTableRecord, entity As Entity)
@@ -242,10 +246,11 @@ Namespace ZwSoft.ZwCAD.DatabaseServices
         ' Copies the entities into the owner block and brings their layers. With Replace, a
         ' same-named layer takes the source's definition.
         Public Sub WblockCloneObjects(identifiers As ObjectIdCollection, id As ObjectId, mapping As IdMapping, cloning As DuplicateRecordCloning, deferTranslation As Boolean)
+            Dim owner = CType(id.Target, BlockTableRecord)
             For Each source As Entity In identifiers.Select(Function(entityId) entityId.Target)
                 Dim sourceLayer As LayerTableRecord = source.Database.Layer(source.Layer), target As LayerTableRecord = Layer(sourceLayer.Name)
                 If cloning = DuplicateRecordCloning.Replace Then target.Name = sourceLayer.Name
-                Append(CType(id.Target, BlockTableRecord), New Entity With {.Type = source.Type, .Layer = source.Layer, .Points = New List(Of Point2d)(source.Points)})
+                Append(owner, New Entity With {.Type = source.Type, .Layer = source.Layer, .Points = New List(Of Point2d)(source.Points)})
             Next
         End Sub
 
