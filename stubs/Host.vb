@@ -55,10 +55,12 @@ Namespace CadHost
             Next
         End Sub
 
-        ' Runs the command of that name, in any case; False when there is none.
+        ' Runs the command of that name, in any case; False when there is none. Then handles the
+        ' pending window messages, as a host's message loop would, so a closed dialog leaves the screen.
         Public Function Run(name As String) As Boolean
             If Not Commands.ContainsKey(name) Then Return False
             Commands(name).Invoke(Nothing, Nothing)
+            System.Windows.Forms.Application.DoEvents()
             Return True
         End Function
 
