@@ -160,13 +160,22 @@ Namespace ZwSoft.ZwCAD.DatabaseServices
         Implements IDisposable
 
         Private ReadOnly Blocks As New BlockTable, Layers As New LayerTable, Viewports As New ViewportTable
+        Private ReadOnly Manager As New TransactionManager
+        Private Disposed As Boolean
 
         Public Property Regenmode As Boolean
         Public Property TileMode As Boolean = True
         Public Property ThumbnailBitmap As Bitmap
         Public Property Extmin As Point3d
         Public Property Extmax As Point3d
-        Public ReadOnly Property TransactionManager As New TransactionManager
+
+        ' A disposed drawing can no longer be used.
+        Public ReadOnly Property TransactionManager As TransactionManager
+            Get
+                If Disposed Then Throw New ObjectDisposedException("Database")
+                Return Manager
+            End Get
+        End Property
 
         ' A default drawing has layer 0, model and paper space and the *Active viewport.
         Public Sub New(buildDefaultDrawing As Boolean, noDocument As Boolean)
@@ -315,6 +324,7 @@ Namespace ZwSoft.ZwCAD.DatabaseServices
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
+            Disposed = True
         End Sub
     End Class
 
@@ -360,6 +370,7 @@ Namespace ZcDb
         AC1800
         AC1021
         AC1024
+        AC1027
     End Enum
 End Namespace
 #End If

@@ -12,6 +12,7 @@ Public Class AutoWblockTests
 #Else
     Private Const Dwg2004 As String = "DWG AC1018", Dxf2000 As String = "DXF AC1015 8"
 #End If
+    Private Const Dxf2013 As String = "DXF AC1027 8"
 
     Private Shared Host As Session, Folder As String, Output As StringWriter
 
@@ -38,8 +39,10 @@ Public Class AutoWblockTests
         End Try
     End Sub
 
-    ' Opens the test drawing in a folder of its own and loads the part, as the host does.
+    ' Clears the saved settings, opens the test drawing in a folder of its own and loads the part,
+    ' as the host does.
     Private Shared Sub Start()
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\VB and VBA Program Settings\AutoWblock", False)
         Folder = Path.Combine(Path.GetTempPath(), "AutoWblockTests", Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Folder)
         File.WriteAllText(Path.Combine(Folder, "Test.dwg"), Drawing)
@@ -163,6 +166,8 @@ Public Class AutoWblockTests
         Assert.Equal({Dwg2004, "VIEW 50 25 55 110", "THUMBNAIL", "LAYER 0", "LAYER Walls", "LINE Walls 0 0 100 50"}, Written("Door.dwg"))
         Assert.Equal({Dwg2004, "VIEW 5 0 0 11", "LAYER 0", "CIRCLE 0 0 0 10 0"}, Written("Window.dwg"))
         Assert.Equal({"old"}, Written("Door.bak"))
+        Dialog(Sub(form) Export(form, "2013 DXF", "Window"))
+        Assert.Equal(Dxf2013, Written("Window.dxf")(0))
     End Sub
 
     <Fact>
@@ -181,7 +186,6 @@ Public Class AutoWblockTests
     <Fact>
     Public Shared Sub ClosingSavesFolderAndFormatForTheNextOpening()
         If Hosted(AddressOf ClosingSavesFolderAndFormatForTheNextOpening) Then Return
-        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\VB and VBA Program Settings\AutoWblock", False)
         Start()
         Dialog(Sub(form)
                    Assert.Equal(Folder & Path.DirectorySeparatorChar, Find(Of TextBox)(form, "FolNam").Text)

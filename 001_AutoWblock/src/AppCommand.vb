@@ -35,6 +35,7 @@ Public Class AppCommand
             ' assembly.
             regKey.SetValue("LOADCTRLS", 2, RegistryValueKind.DWord)
             regKey.SetValue("MANAGED", 1, RegistryValueKind.DWord)
+            regKey.Close()
 
             Dim message0 As String = vbCr & "*** " & sAppName & " Registered for Autoloading ***" & vbCrLf
             Application.DocumentManager.MdiActiveDocument.Editor.WriteMessage(message0)

@@ -21,6 +21,7 @@ Public Class AppCommand
             ' marks it as a .NET assembly.
             subKey.SetValue("LOADCTRLS", 2, Microsoft.Win32.RegistryValueKind.DWord)
             subKey.SetValue("MANAGED", 1, Microsoft.Win32.RegistryValueKind.DWord)
+            subKey.Close()
 
             Dim sMsgAutoLoadOn As String = vbCr & "*** " & sProductName & " Registered for Autoloading ***" & vbCrLf
             Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Editor.WriteMessage(sMsgAutoLoadOn)

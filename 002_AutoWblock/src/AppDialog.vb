@@ -112,7 +112,7 @@ Public Class AppDialog
             Case "2004 DXF" : DatBas.DxfOut(FilNam, 8, DwgVersion.AC1018)
             Case "2007 DXF" : DatBas.DxfOut(FilNam, 8, DwgVersion.AC1021)
             Case "2010 DXF" : DatBas.DxfOut(FilNam, 8, DwgVersion.AC1024)
-            Case "2013 DXF" : DatBas.DxfOut(FilNam, 8, DwgVersion.AC1024)
+            Case "2013 DXF" : DatBas.DxfOut(FilNam, 8, DwgVersion.AC1027)
          End Select
       End If
    End Sub
@@ -121,8 +121,8 @@ Public Class AppDialog
       ' The list is rebuilt from the active drawing each time the type changes. ObjLst is sorted,
       ' so items show by name.
       ObjLst.Items.Clear()
-      Using AcaDbs As Database = DocumentManager.MdiActiveDocument.Database,
-            AcaTrn As Transaction = AcaDbs.TransactionManager.StartTransaction
+      Dim AcaDbs As Database = DocumentManager.MdiActiveDocument.Database
+      Using AcaTrn As Transaction = AcaDbs.TransactionManager.StartTransaction
          Select Case ExpTyp.Text
             Case "Blocks"
                Using BlkTbl As BlockTable = AcaDbs.BlockTableId.GetObject(OpenMode.ForRead)
@@ -160,6 +160,7 @@ Public Class AppDialog
    ' Form closing.
    Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
       ' Save User Settings
+      SaveSetting(AppNam, SecNam, "ExpTyp", ExpTyp.Text)
       SaveSetting(AppNam, SecNam, "FolNam", FolNam.Text)
       SaveSetting(AppNam, SecNam, "OutFmt", OutFmt.Text)
    End Sub

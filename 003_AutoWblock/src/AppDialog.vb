@@ -90,7 +90,7 @@ Public Class AppDialog
                     End Select
                 End Using
             End With
-            ' Closing runs FormClosing, which stores the folder and format.
+            ' Closing runs FormClosing, which stores the export type, folder and format.
             Close()
         Else
             ' Nothing is checked, so the dialog stays open.
@@ -150,14 +150,14 @@ Public Class AppDialog
                 Case "2010 DXF"
                     DatBas.DxfOut(FilNam, 8, ZcDb.ZcDbDwgVersion.AC1024, False)
                 Case "2013 DXF"
-                    DatBas.DxfOut(FilNam, 8, ZcDb.ZcDbDwgVersion.AC1024, False)
+                    DatBas.DxfOut(FilNam, 8, ZcDb.ZcDbDwgVersion.AC1027, False)
             End Select
         End If
     End Sub
 
     Private Sub ExpTyp_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExpTyp.SelectedIndexChanged
         ObjLst.Items.Clear()
-        Using Db As ZwSoft.ZwCAD.DatabaseServices.Database = ZwSoft.ZwCAD.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database
+        Dim Db As ZwSoft.ZwCAD.DatabaseServices.Database = ZwSoft.ZwCAD.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database
             Using Tr As Transaction = Db.TransactionManager.StartTransaction
                 Select Case ExpTyp.Text
                     Case "Blocks"
@@ -184,7 +184,6 @@ Public Class AppDialog
                         End Using
                 End Select
             End Using
-        End Using
     End Sub
 
     Private Sub FolSel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FolSel.Click
@@ -202,6 +201,7 @@ Public Class AppDialog
     End Sub
 
     Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        SaveSetting(AppNam, SecNam, "ExpTyp", ExpTyp.Text)
         SaveSetting(AppNam, SecNam, "FolNam", FolNam.Text)
         SaveSetting(AppNam, SecNam, "OutFmt", OutFmt.Text)
     End Sub
