@@ -10,7 +10,7 @@ Public Class AppDialog
       If Not FolNam.Text.EndsWith("\") Then FolNam.Text &= "\"
       ' OutFmt items read like "2004 DWG", so Substring(5) keeps "dwg" or "dxf", which becomes the
       ' file extension. Text shorter than five characters would throw here.
-      Dim ExpSiz As Integer = 0, ExpTxt As String = OutFmt.Text.Substring(5).ToLower
+      Dim ExpCnt As Integer = 0, ExpTxt As String = OutFmt.Text.Substring(5).ToLower
       If ObjLst.CheckedItems.Count > 0 Then
          Dim AcaVer As Double = AppSupport.Version()
          Dim AcaDbs As Database = DocumentManager.MdiActiveDocument.Database
@@ -29,7 +29,7 @@ Public Class AppDialog
                      End Using
                      ' Progress is the share of checked items done. For example, 3 of 8 gives
                      ' 37.5, which CInt rounds to 38.
-                     ExpSiz += 1 : ProBar.Value = CInt(ExpSiz / ObjLst.CheckedItems.Count * 100)
+                     ExpCnt += 1 : ProBar.Value = CInt(ExpCnt / ObjLst.CheckedItems.Count * 100)
                      ' The export runs on the UI thread, so DoEvents lets the bar and label
                      ' repaint between files.
                      Application.DoEvents()
@@ -38,18 +38,18 @@ Public Class AppDialog
                   Cursor = Cursors.WaitCursor : Application.DoEvents()
                   ' One pass over model space groups entity ids by layer name, so each checked
                   ' layer is cloned without scanning again.
-                  Dim SmlDic As New Dictionary(Of String, ObjectIdCollection) : Dim BlkRec As BlockTableRecord = AcaTrn.GetObject(SymbolUtilityServices.GetBlockModelSpaceId(AcaDbs), OpenMode.ForWrite, False, True)
+                  Dim LyrDic As New Dictionary(Of String, ObjectIdCollection) : Dim BlkRec As BlockTableRecord = AcaTrn.GetObject(SymbolUtilityServices.GetBlockModelSpaceId(AcaDbs), OpenMode.ForWrite, False, True)
                   For Each BlkObjId As ObjectId In BlkRec ' Loop through model space and fill dictionary
                      Dim CurEnt As Entity = AcaTrn.GetObject(BlkObjId, OpenMode.ForRead) : Dim EntLyr As String = CurEnt.Layer
-                     If Not SmlDic.ContainsKey(EntLyr) Then SmlDic.Add(EntLyr, New ObjectIdCollection)
-                     SmlDic.Item(EntLyr).Add(BlkObjId)
+                     If Not LyrDic.ContainsKey(EntLyr) Then LyrDic.Add(EntLyr, New ObjectIdCollection)
+                     LyrDic.Item(EntLyr).Add(BlkObjId)
                   Next
                   Cursor = Cursors.Default : Application.DoEvents()
                   For Each LyrNam As String In ObjLst.CheckedItems
                      ' A checked layer with no model-space objects writes no file but still counts
                      ' toward progress.
-                     If SmlDic.ContainsKey(LyrNam) Then
-                        Dim ObjIdCol As ObjectIdCollection = SmlDic.Item(LyrNam), DwgFil As String = FolNam.Text & LyrNam & "." & ExpTxt
+                     If LyrDic.ContainsKey(LyrNam) Then
+                        Dim ObjIdCol As ObjectIdCollection = LyrDic.Item(LyrNam), DwgFil As String = FolNam.Text & LyrNam & "." & ExpTxt
                         ' The database is built with default tables so cloned objects have a model
                         ' space to land in.
                         Using NewDbs As New Database(True, True), NewTrn As Transaction = NewDbs.TransactionManager.StartTransaction
@@ -60,7 +60,7 @@ Public Class AppDialog
                            DwgSave(DwgFil, NewDbs)
                         End Using
                      End If
-                     ExpSiz += 1 : ProBar.Value = CInt(ExpSiz / ObjLst.CheckedItems.Count * 100)
+                     ExpCnt += 1 : ProBar.Value = CInt(ExpCnt / ObjLst.CheckedItems.Count * 100)
                      Application.DoEvents()
                   Next ' LyrNam
             End Select
@@ -158,7 +158,7 @@ Public Class AppDialog
    End Sub
 
    ' Form closing.
-   Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+   Private Sub AppDialog_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
       ' Save User Settings
       SaveSetting(AppNam, SecNam, "ExpTyp", ExpTyp.Text)
       SaveSetting(AppNam, SecNam, "FolNam", FolNam.Text)
@@ -166,7 +166,7 @@ Public Class AppDialog
    End Sub
 
    ' Form has been loaded.
-   Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+   Private Sub AppDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
       Me.Text = My.Application.Info.ProductName & " " & My.Application.Info.Version.Major.ToString & "." & My.Application.Info.Version.Minor.ToString
       ' Setting the text selects the matching item, which raises SelectedIndexChanged and fills
       ' the list.
@@ -177,7 +177,7 @@ Public Class AppDialog
    End Sub
 
    ' Form being resized.
-   Private Sub MainForm_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+   Private Sub AppDialog_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
       ' Keeps the progress bar spanning the status strip, less 6 pixels.
       ProBar.Width = StaStr.Width - 6
    End Sub

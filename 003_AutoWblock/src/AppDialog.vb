@@ -200,13 +200,13 @@ Public Class AppDialog
         End Using
     End Sub
 
-    Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub AppDialog_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         SaveSetting(AppNam, SecNam, "ExpTyp", ExpTyp.Text)
         SaveSetting(AppNam, SecNam, "FolNam", FolNam.Text)
         SaveSetting(AppNam, SecNam, "OutFmt", OutFmt.Text)
     End Sub
 
-    Private Sub MainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub AppDialog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Text = My.Application.Info.ProductName & " " & My.Application.Info.Version.Major.ToString & "." & My.Application.Info.Version.Minor.ToString
         ' Setting the text selects the matching item, which raises SelectedIndexChanged and fills
         ' the list. The text must match an item exactly, because a DropDownList ignores text it
@@ -218,7 +218,7 @@ Public Class AppDialog
         OutFmt.Text = GetSetting(AppNam, SecNam, "OutFmt", "2004 DWG")
     End Sub
 
-    Private Sub MainForm_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub AppDialog_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Keeps the bar 6 pixels narrower than the strip as the form resizes.
         ProBar.Width = StaStr.Width - 6
     End Sub
