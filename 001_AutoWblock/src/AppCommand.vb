@@ -26,8 +26,7 @@ Public Class AppCommand
 
             ' The entry is written only when its Description value is absent, so it is created
             ' once and an existing entry is never rewritten, even if the DLL moves.
-            Dim regKey As RegistryKey = Nothing
-            regKey = My.Computer.Registry.CurrentUser.CreateSubKey(sAppKey)
+            Dim regKey As RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey(sAppKey)
 
             regKey.SetValue("DESCRIPTION", sAppDesc, RegistryValueKind.String)
             regKey.SetValue("LOADER", sAppDLL, RegistryValueKind.String)
@@ -37,13 +36,11 @@ Public Class AppCommand
             regKey.SetValue("MANAGED", 1, RegistryValueKind.DWord)
             regKey.Close()
 
-            Dim message0 As String = vbCr & "*** " & sAppName & " Registered for Autoloading ***" & vbCrLf
-            Application.DocumentManager.MdiActiveDocument.Editor.WriteMessage(message0)
+            Application.DocumentManager.MdiActiveDocument.Editor.WriteMessage(vbCr & "*** " & sAppName & " Registered for Autoloading ***" & vbCrLf)
 
         End If
         '#########################################################################################################
-        Dim message1 As String = vbCr & "AlreMex Automated Wblock Freeware loaded, type AutoWblock to run." & vbCrLf
-        Application.DocumentManager.MdiActiveDocument.Editor.WriteMessage(message1)
+        Application.DocumentManager.MdiActiveDocument.Editor.WriteMessage(vbCr & "AlreMex Automated Wblock Freeware loaded, type AutoWblock to run." & vbCrLf)
 
     End Sub
 
@@ -62,9 +59,7 @@ Public Class AppCommand
     End Sub
 
     Public Function ProductKeyFull() As String
-        Dim sProductKeyFull As String = ""
-        sProductKeyFull = Autodesk.AutoCAD.Runtime.SystemObjects.DynamicLinker.ProductKey
-        Return sProductKeyFull
+        Return SystemObjects.DynamicLinker.ProductKey
     End Function
 
 End Class

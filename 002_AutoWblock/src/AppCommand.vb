@@ -13,8 +13,7 @@ Public Class AppCommand
         ' Registry value names are case-insensitive, so this lookup finds the "DESCRIPTION" value
         ' written below; once it exists, later loads skip re-registration.
         If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & sAppKey, "Description", Nothing) = Nothing Then
-            Dim subKey As Microsoft.Win32.RegistryKey = Nothing
-            subKey = My.Computer.Registry.CurrentUser.CreateSubKey(sAppKey)
+            Dim subKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey(sAppKey)
             subKey.SetValue("DESCRIPTION", sDescription, Microsoft.Win32.RegistryValueKind.String)
             subKey.SetValue("LOADER", sLoaderPath, Microsoft.Win32.RegistryValueKind.String)
             ' A LOADCTRLS value of 2 asks the host to load the assembly at startup, and MANAGED 1
@@ -23,11 +22,9 @@ Public Class AppCommand
             subKey.SetValue("MANAGED", 1, Microsoft.Win32.RegistryValueKind.DWord)
             subKey.Close()
 
-            Dim sMsgAutoLoadOn As String = vbCr & "*** " & sProductName & " Registered for Autoloading ***" & vbCrLf
-            Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Editor.WriteMessage(sMsgAutoLoadOn)
+            Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Editor.WriteMessage(vbCr & "*** " & sProductName & " Registered for Autoloading ***" & vbCrLf)
         End If
-        Dim sMsgProgramLoaded As String = vbCr & "AlreMex Automated Wblock Freeware loaded, type AutoWblock to run." & vbCrLf
-        Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Editor.WriteMessage(sMsgProgramLoaded)
+        Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Editor.WriteMessage(vbCr & "AlreMex Automated Wblock Freeware loaded, type AutoWblock to run." & vbCrLf)
 
     End Sub
 
@@ -43,9 +40,7 @@ Public Class AppCommand
         End Using
     End Sub
     Function ProductKeyFull() As String
-        Dim reukey As String = ""
-        reukey = HostApplicationServices.Current.RegistryProductRootKey
-        Return reukey
+        Return HostApplicationServices.Current.RegistryProductRootKey
     End Function
 
 End Class
