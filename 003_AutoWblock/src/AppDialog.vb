@@ -193,8 +193,7 @@ Public Class AppDialog
             If FolNam.Text.Length > 0 Then
                 FolBro.SelectedPath = FolNam.Text
             End If
-            Dim BroRes As System.Windows.Forms.DialogResult = FolBro.ShowDialog
-            If BroRes = Windows.Forms.DialogResult.OK Then
+            If FolBro.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FolNam.Text = FolBro.SelectedPath
             End If
         End Using
@@ -212,7 +211,7 @@ Public Class AppDialog
         ' the list. The text must match an item exactly, because a DropDownList ignores text it
         ' doesn't list.
         ExpTyp.Text = GetSetting(AppNam, SecNam, "ExpTyp", "Blocks")
-        Dim DWGPREFIX As String = CStr(ZwSoft.ZwCAD.ApplicationServices.Application.GetSystemVariable("DWGPREFIX"))
+        Dim DWGPREFIX As String = ZwSoft.ZwCAD.ApplicationServices.Application.GetSystemVariable("DWGPREFIX")
         ' Without a stored folder, the active drawing's folder is used.
         FolNam.Text = GetSetting(AppNam, SecNam, "FolNam", DWGPREFIX)
         OutFmt.Text = GetSetting(AppNam, SecNam, "OutFmt", "2004 DWG")
