@@ -158,32 +158,32 @@ Public Class AppDialog
     Private Sub ExpTyp_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExpTyp.SelectedIndexChanged
         ObjLst.Items.Clear()
         Dim Db As ZwSoft.ZwCAD.DatabaseServices.Database = ZwSoft.ZwCAD.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database
-            Using Tr As Transaction = Db.TransactionManager.StartTransaction
-                Select Case ExpTyp.Text
-                    Case "Blocks"
-                        Using BlkTbl As BlockTable = Db.BlockTableId.GetObject(OpenMode.ForRead)
-                            For Each BlkTblRecID As ObjectId In BlkTbl
-                                Dim BlkTblRec As BlockTableRecord = Tr.GetObject(BlkTblRecID, OpenMode.ForRead)
-                                ' Leaves out xref-dependent blocks, layout blocks and names
-                                ' starting with "*".
-                                If BlkTblRec.IsDependent = False AndAlso BlkTblRec.IsLayout = False AndAlso BlkTblRec.Name.StartsWith("*") = False Then
-                                    ObjLst.Items.Add(BlkTblRec.Name)
+        Using Tr As Transaction = Db.TransactionManager.StartTransaction
+            Select Case ExpTyp.Text
+                Case "Blocks"
+                    Using BlkTbl As BlockTable = Db.BlockTableId.GetObject(OpenMode.ForRead)
+                        For Each BlkTblRecID As ObjectId In BlkTbl
+                            Dim BlkTblRec As BlockTableRecord = Tr.GetObject(BlkTblRecID, OpenMode.ForRead)
+                            ' Leaves out xref-dependent blocks, layout blocks and names
+                            ' starting with "*".
+                            If BlkTblRec.IsDependent = False AndAlso BlkTblRec.IsLayout = False AndAlso BlkTblRec.Name.StartsWith("*") = False Then
+                                ObjLst.Items.Add(BlkTblRec.Name)
+                            End If
+                        Next
+                    End Using
+                Case "Layers"
+                    Using LyrTbl As LayerTable = Db.LayerTableId.GetObject(OpenMode.ForRead)
+                        For Each LyrTblRecId As ObjectId In LyrTbl
+                            Using LyrTblRec As LayerTableRecord = Tr.GetObject(LyrTblRecId, OpenMode.ForRead)
+                                ' Xref-dependent layers are not offered.
+                                If LyrTblRec.IsDependent = False Then
+                                    ObjLst.Items.Add(LyrTblRec.Name)
                                 End If
-                            Next
-                        End Using
-                    Case "Layers"
-                        Using LyrTbl As LayerTable = Db.LayerTableId.GetObject(OpenMode.ForRead)
-                            For Each LyrTblRecId As ObjectId In LyrTbl
-                                Using LyrTblRec As LayerTableRecord = Tr.GetObject(LyrTblRecId, OpenMode.ForRead)
-                                    ' Xref-dependent layers are not offered.
-                                    If LyrTblRec.IsDependent = False Then
-                                        ObjLst.Items.Add(LyrTblRec.Name)
-                                    End If
-                                End Using
-                            Next
-                        End Using
-                End Select
-            End Using
+                            End Using
+                        Next
+                    End Using
+            End Select
+        End Using
     End Sub
 
     Private Sub FolSel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FolSel.Click
